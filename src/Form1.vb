@@ -223,6 +223,7 @@ Public Class Form1
             ' branch and Export both rely on it matching the grid's row count.
             SN = SN + 1
             If SN = 1 Then Draw_Scale()
+            btnExport.Enabled = True
             ix = DataGridView1.Rows.Add()
             DataGridView1.Rows(ix).Cells(0).Value = Format(SN, "0000")
             DataGridView1.Rows(ix).Cells(1).Value = "20" & Format(yy, "00") & "/" & Format(mt, "00") & "/" & Format(dd, "00")
