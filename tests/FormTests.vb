@@ -11,6 +11,7 @@ Public Class FormTests
     ' What the program has sent to the meter, a character a byte.
     Private received As String = ""
 
+    ' Model PH800, version 1.2 ("PH800X12"), and serial number A1234567.
     Private Const PH800 As String = "3C534850483830305831323E"
     Private Const Serial As String = "3C534C41313233343536373E"
     ' USA buffers, calibration due in 30 days, three points; manual saving; Celsius, HOLD off.

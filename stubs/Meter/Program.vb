@@ -10,9 +10,10 @@ Module Program
         For Each line As String In File.ReadAllLines(dataFile)
             line = line.Split("#"c)(0).Trim()
             If line = "" Then Continue For
+            Dim frames As List(Of Byte) = answers("&" & line.Substring(0, 2) & "#")
             Dim hex As String = line.Substring(2).Replace(" ", "")
             For i As Integer = 0 To hex.Length - 2 Step 2
-                answers("&" & line.Substring(0, 2) & "#").Add(Convert.ToByte(hex.Substring(i, 2), 16))
+                frames.Add(Convert.ToByte(hex.Substring(i, 2), 16))
             Next
         Next
 
