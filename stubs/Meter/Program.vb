@@ -35,11 +35,9 @@ Module Program
                     Dim command As String = text.Substring(0, size)
                     If command.StartsWith("&DT") Then
                         Console.WriteLine("Clock set to {0}/{1:00}/{2:00} {3:00}:{4:00}:{5:00}", 2000 + received(3), received(4), received(5), received(6), received(7), received(8))
-                    ElseIf answers.ContainsKey(command) Then
-                        If command <> "&OK#" Then Console.WriteLine("Command " & command)
-                        meter.Write(answers(command).ToArray())
                     Else
-                        Console.WriteLine("Command " & command)
+                        If command <> "&OK#" Then Console.WriteLine("Command " & command)
+                        If answers.ContainsKey(command) Then meter.Write(answers(command).ToArray())
                     End If
                     received.RemoveRange(0, size)
                 Loop
