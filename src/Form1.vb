@@ -61,11 +61,17 @@ Public Class Form1
             If ComboBox1.Text = "" Then
                 MsgBox("")
             Else
+                SerialPort1.PortName = ComboBox1.Text
+                ' A port that is in use or gone leaves the buttons as they are.
+                Try
+                    SerialPort1.Open()
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
                 btnRefresh.Enabled = False
                 btnSyncDT.Enabled = True
                 btnOpenClose.Text = "Close"
-                SerialPort1.PortName = ComboBox1.Text
-                SerialPort1.Open()
                 ' Timer1 sends "&OK#" every 1000 ms and Timer2 polls the receive buffer every 5 ms
                 ' while the port is open.
                 Timer1.Enabled = True

@@ -72,6 +72,19 @@ Public Class FormTests
     End Sub
 
     <Fact> Public Sub OpenPollsTheMeterEverySecondAndCloseStops()
+        ' A port that is gone: Open shows a message, which the timer closes, and changes nothing.
+        form.ComboBox1.Text = "/dev/ttyUSB92"
+        Dim messages As Integer = 0
+        Using closer As New System.Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+            AddHandler closer.Tick, Sub()
+                                        Dim box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f IsNot form)
+                                        If box IsNot Nothing Then messages += 1 : box.Close()
+                                    End Sub
+            form.btnOpenClose.PerformClick()
+        End Using
+        Assert.Equal(1, messages)
+        Assert.Equal("Open", form.btnOpenClose.Text)
+        Assert.False(form.btnSyncDT.Enabled)
         OpenPort()
         Assert.True(form.btnSyncDT.Enabled)
         Assert.False(form.btnRefresh.Enabled)
