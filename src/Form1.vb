@@ -108,12 +108,19 @@ Public Class Form1
                 ' byte so that the Mid offsets used by the decoders stay aligned.
                 If rx(i) < &H10 Then strRxd = strRxd & "0"
                 strRxd = strRxd & Hex(rx(i))
+                ' A marker counts only where a byte starts, at an odd position of the hex text.
                 Dim p1 As Integer = InStr(strRxd, "3C")
+                While p1 Mod 2 = 0 And p1 > 0
+                    p1 = InStr(p1 + 1, strRxd, "3C")
+                End While
                 If p1 > 0 Then
                     ' The end marker is searched for only from 22 characters past the start
                     ' marker, so every frame carries at least 10 payload bytes, and a 3E byte
                     ' inside those 10 bytes does not end the frame early.
                     Dim p2 As Integer = InStr(p1 + 22, strRxd, "3E")
+                    While p2 Mod 2 = 0 And p2 > 0
+                        p2 = InStr(p2 + 1, strRxd, "3E")
+                    End While
                     If p2 > 0 Then
                         ' x holds the payload as hex text. The first byte is the packet type and
                         ' the second the subtype, and 16-bit words follow as four hex digits at

@@ -187,6 +187,9 @@ Public Class FormTests
         Send(frames.Substring(10))
         Assert.True(WaitFor(Function() form.lblList3.Text = "SerialNumber: A1234567"))
         Assert.Equal("Model: PH800", form.lblList1.Text)
+        ' The end of a reading, as when the port opens mid-frame: its bytes 03 C6 hold "3C" across a byte.
+        Send("03C60E3E" & Reading("03DE358E50F8C60E"))
+        Assert.True(WaitFor(Function() Rows().Length = 1))
     End Sub
 
     <Fact> Public Sub PHRangesComeBeforeThePackedFormAndHighWordsStayPositive()
