@@ -341,7 +341,7 @@ Public Class Form1
             HOLD_EN = j \ 256 : j = j Mod 256
             CF = j \ 128 : j = j Mod 128
             BT = j \ 32 : j = j Mod 32
-            DO_res = j Mod 8 : AC = j Mod 8
+            DO_res = j \ 8 : AC = j Mod 8
             j = Val("&H" & Mid(x, 9, 4))
             If j < 0 Then j = j + 65536
             TS = j
